@@ -57,7 +57,7 @@ Public Class CVServiceStandIn
         Dim answer As XElement
         If list Is Nothing Then
             ctx.Response.StatusCode = 500
-            answer = New XElement(Soap + "Fault", New XElement("faultcode", "soap:Client"), New XElement("faultstring", "Unknown operation: " & op))
+            answer = New XElement(Soap + "Fault", New XElement("faultcode", "soap:Client"), New XElement("faultstring", "Unknown operation: " & op), New XElement("detail"))
         Else
             Dim ns As XNamespace = request.Name.Namespace
             answer = New XElement(ns + (op & "Response"), New XElement(ns + (op & "Result"), String.Concat(list.Nodes)))
