@@ -14,10 +14,13 @@ Public Class HISWEBAOSERVERTests
         Return file
     End Function
 
-    ''' <summary>Gauges A, B, C at (1,10), (2,20), (3,30); those in shapeless get no point.</summary>
+    ''' <summary>Gauges A, B, C (OIDs 11-13) at (1,10), (2,20), (3,30); those in shapeless get no point.</summary>
     Private Shared Function Gauges(ParamArray shapeless() As String) As IFeatureCursor
         Dim fc As New FeatureClass("Gauges", New Field("SITECODE", esriFieldType.esriFieldTypeString), New Field("HYDROID", esriFieldType.esriFieldTypeInteger),
                                    New Field("OBS", esriFieldType.esriFieldTypeDate), New Field("GID", esriFieldType.esriFieldTypeGUID), New Field("NAME", esriFieldType.esriFieldTypeString))
+        For i As Integer = 1 To 10
+            fc.CreateFeature()
+        Next
         For i As Integer = 1 To 3
             Dim f As IFeature = fc.CreateFeature()
             f.Value(2) = ChrW(64 + i) : f.Value(3) = 99 : f.Value(4) = Now : f.Value(5) = Guid.NewGuid.ToString("B") : f.Value(6) = "Gauge " & i
@@ -69,6 +72,7 @@ Public Class HISWEBAOSERVERTests
         Assert.Equal({5, 6, 7}, {"A", "B", "C"}.Select(Function(s) CInt(sites(s))))
 
         Dim copied As List(Of IFeature) = Rows(target)
+        ' The target numbers its own OBJECTIDs; the write of the source's is ignored.
         Assert.Equal({1, 2, 3}, copied.Select(Function(f) f.OID))
         Assert.Equal({5, 6, 7}, copied.Select(Function(f) CInt(f.Value(3))))
         Assert.Equal("B", copied(1).Value(2))

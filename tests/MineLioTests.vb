@@ -79,17 +79,17 @@ Public Class MineLioTests
         End Using
     End Sub
 
-    Private Shared ReadOnly Shared12 As String() = {"GetCensorCodeCV", "GetDataTypeCV", "GetGeneralCategoryCV", "GetSampleMediumCV", "GetSampleTypeCV", "GetTopicCategoryCV",
+    Private Shared ReadOnly SharedOperations As String() = {"GetCensorCodeCV", "GetDataTypeCV", "GetGeneralCategoryCV", "GetSampleMediumCV", "GetSampleTypeCV", "GetTopicCategoryCV",
                                                     "GetValueTypeCV", "GetVariableNameCV", "GetVerticalDatumCV", "GetSpatialReferences", "GetUnits"}
 
     <Fact>
     Public Sub M3_ODMCVServiceServesEachList()
-        CallsEveryOperation(New ODMCVService(), Shared12.Concat({"GetSpeciationCV"}).ToArray)
+        CallsEveryOperation(New ODMCVService(), SharedOperations.Concat({"GetSpeciationCV"}).ToArray)
     End Sub
 
     <Fact>
     Public Sub M4_ODMCVServesEachList()
-        CallsEveryOperation(New ODMCV(), Shared12.Concat({"GetQualityControlLevels"}).ToArray)
+        CallsEveryOperation(New ODMCV(), SharedOperations.Concat({"GetQualityControlLevels"}).ToArray)
     End Sub
 
     <Fact>
