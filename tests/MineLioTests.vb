@@ -29,6 +29,16 @@ Public Class MineLioTests
         End Using
         g_CurrConnSettings = Nothing
         Assert.False(WriteSettings())
+
+        ' A Timeout of 0 (nothing saved yet) keeps SqlClient's default, so a port where nothing
+        ' listens fails instead of waiting for ever.
+        Dim unused As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        unused.Start()
+        Dim port As Integer = CType(unused.LocalEndpoint, Net.IPEndPoint).Port
+        unused.Stop()
+        Dim test As Tasks.Task(Of Boolean) = Tasks.Task.Run(Function() TestDBConnection(New clsConnectionSettings("127.0.0.1," & port, "ODM", 0, False, "odm", "secret"), "NONE"))
+        Assert.True(test.Wait(60000), "TestDBConnection with a Timeout of 0 did not return")
+        Assert.False(test.Result)
     End Sub
 
     ''' <summary>M2 then M1 in two processes of the example program: the saved settings survive.</summary>

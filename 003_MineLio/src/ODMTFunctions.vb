@@ -4,7 +4,8 @@ Module ODMTFunctions
 
     ''' <summary>
     ''' Opens, then closes, a connection to the database the settings name, and says whether it
-    ''' opened. A failure is shown to the user, unless ErrorDisplay is "NONE".
+    ''' opened. A failure is shown to the user, unless ErrorDisplay is "NONE". A Timeout of 0 means
+    ''' none was set, and SqlClient's own default connect timeout is kept.
     ''' </summary>
     Public Function TestDBConnection(ByVal Settings As clsConnectionSettings, ByVal ErrorDisplay As String) As Boolean
         Dim builder As New SqlConnectionStringBuilder
@@ -15,7 +16,7 @@ Module ODMTFunctions
             builder.UserID = Settings.UserID
             builder.Password = Settings.Password
         End If
-        builder.ConnectTimeout = Settings.Timeout
+        If Settings.Timeout > 0 Then builder.ConnectTimeout = Settings.Timeout
         Try
             Using conn As New SqlConnection(builder.ConnectionString)
                 conn.Open()
