@@ -740,25 +740,28 @@ Public Class ApSConfig
 
         ' Create the command object.
         Dim cmdTest As OleDbCommand
+        Dim cnTest As OleDbConnection = Nothing
 
         Dim lTicks As Long = System.DateTime.Now.Ticks
 
 
         Try
 
-            Dim cnTest As OleDbConnection = New _
+            cnTest = New _
             OleDbConnection(sDBCon)
             cnTest.Open()
 
             cmdTest = New OleDbCommand(sSQL, cnTest)
 
             ' Closing the reader also closes the connection, so the caller must close the reader.
-            ' Any error, such as a bad connection string or bad SQL, returns Nothing.
+            ' Any error, such as a bad connection string or bad SQL, is logged, closes the
+            ' connection and returns Nothing.
             Return cmdTest.ExecuteReader(CommandBehavior.CloseConnection)
 
 
         Catch ex As Exception
-
+            write2Log("getDBReader: " & ex.ToString, True)
+            If cnTest IsNot Nothing Then cnTest.Dispose()
         End Try
 
         Return Nothing
@@ -812,11 +815,11 @@ Public Class ApSConfig
         Try
             If Deliminator = "" Then Deliminator = "."
             Dim parts() As String
-            parts = FullName.Split(CChar("."))
+            parts = FullName.Split(CChar(Deliminator))
             Dim iParts As Integer = parts.Length
-            ' Returns the text after the last dot. For example, "DB.OWNER.PARCELS" gives
-            ' "PARCELS". Text without a dot comes back whole, and a trailing dot gives an empty
-            ' string.
+            ' Returns the text after the last delimiter (a dot by default). For example,
+            ' "DB.OWNER.PARCELS" gives "PARCELS". Text without the delimiter comes back whole, and
+            ' a trailing delimiter gives an empty string.
             Return parts(iParts - 1)
         Catch ex As Exception
             Return FullName
