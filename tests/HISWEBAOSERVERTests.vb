@@ -2,7 +2,7 @@ Imports ESRI.ArcGIS.DataSourcesGDB
 Imports ESRI.ArcGIS.Geodatabase
 Imports ESRI.ArcGIS.Geometry
 
-''' <summary>Part 002 (HISWEBAOSERVER), called as its COM clients do: jobs H1 and H2.</summary>
+''' <summary>Part 002 (HISWEBAOSERVER), called as its COM clients do: DoTest and CopyFeatures.</summary>
 Public Class HISWEBAOSERVERTests
 
     Private Shared Function NewTarget() As String
@@ -43,7 +43,7 @@ Public Class HISWEBAOSERVERTests
     End Function
 
     <Fact>
-    Public Sub H1_DoTestAddsAPointToTheGeodatabaseAndEchoesOtherInput()
+    Public Sub DoTestAddsAPointToTheGeodatabaseAndEchoesOtherInput()
         File.WriteAllText(Path.Combine(Environment.CurrentDirectory, "HIS.MDB"), "<Workspace><FeatureClass Name=""NWIS_DailyValue"" /></Workspace>")
         Dim op As Object = CreateObject("HISWEBAOSERVER.HISWEBAOOp")
         Assert.Equal("1", op.DoTest("his.mdb"))
@@ -61,7 +61,7 @@ Public Class HISWEBAOSERVERTests
     End Sub
 
     <Fact>
-    Public Sub H2_CopyFeaturesNumbersHydroIDsIntoTheCallersHashtable()
+    Public Sub CopyFeaturesNumbersHydroIDsIntoTheCallersHashtable()
         Dim target As String = NewTarget()
         Dim ht As New Hashtable From {{"TARGETWORKSPACE", target}, {"LAYERNAME", "Sites"}, {"SITECODE", "SITECODE"}, {"NEXTHYDROID", 5}}
         Dim op As Object = CreateObject("HISWEBAOSERVER.HISWEBAOOp")
@@ -84,7 +84,7 @@ Public Class HISWEBAOSERVERTests
     End Sub
 
     <Fact>
-    Public Sub H2_CopyFeaturesGathersErrorsInMSG()
+    Public Sub CopyFeaturesGathersErrorsInMSG()
         ' A feature without a point fails CopyFeature, yet still gets its HydroID and is stored.
         Dim target As String = NewTarget()
         Dim ht As New Hashtable From {{"TARGETWORKSPACE", target}, {"LAYERNAME", "Sites"}, {"SITECODE", "SITECODE"}}

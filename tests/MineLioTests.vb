@@ -6,11 +6,11 @@ Imports MineLio
 Imports MineLio.wrCVUpdate
 Imports Servers
 
-''' <summary>Part 003 (MineLio): jobs M1–M4, against the SQL Server and CV service stand-ins.</summary>
+''' <summary>Part 003 (MineLio): GetSettings, WriteSettings and the two CV clients, against the SQL Server and CV service stand-ins.</summary>
 Public Class MineLioTests
 
     <Fact>
-    Public Sub M1_M2_SavedSettingsAreReadBackAndTestedAgainstTheDatabase()
+    Public Sub SavedSettingsAreReadBackAndTestedAgainstTheDatabase()
         Using server As New SqlServerStandIn(0, "ODM", "odm", "secret")
             g_CurrConnSettings = New clsConnectionSettings("127.0.0.1," & server.Port, "ODM", 10, False, "odm", "secret")
             Assert.True(WriteSettings())
@@ -41,9 +41,9 @@ Public Class MineLioTests
         Assert.False(test.Result)
     End Sub
 
-    ''' <summary>M2 then M1 in two processes of the example program: the saved settings survive.</summary>
+    ''' <summary>WriteSettings then GetSettings in two processes of the example program: the saved settings survive.</summary>
     <Fact>
-    Public Sub M1_M2_ANewProcessReadsTheSavedSettings()
+    Public Sub ANewProcessReadsTheSavedSettings()
         Using server As New SqlServerStandIn(0, "ODM", "odm", "secret")
             Assert.Equal("WriteSettings: True", Example("settings-save 127.0.0.1," & server.Port & " ODM odm secret"))
             Assert.Equal("GetSettings: True server=127.0.0.1," & server.Port & " database=ODM", Example("settings-load"))
@@ -93,17 +93,17 @@ Public Class MineLioTests
                                                     "GetValueTypeCV", "GetVariableNameCV", "GetVerticalDatumCV", "GetSpatialReferences", "GetUnits"}
 
     <Fact>
-    Public Sub M3_ODMCVServiceServesEachList()
+    Public Sub ODMCVServiceServesEachList()
         CallsEveryOperation(New ODMCVService(), SharedOperations.Concat({"GetSpeciationCV"}).ToArray)
     End Sub
 
     <Fact>
-    Public Sub M4_ODMCVServesEachList()
+    Public Sub ODMCVServesEachList()
         CallsEveryOperation(New ODMCV(), SharedOperations.Concat({"GetQualityControlLevels"}).ToArray)
     End Sub
 
     <Fact>
-    Public Sub M3_AFaultComesBackAsAnExceptionOrInError()
+    Public Sub AFaultComesBackAsAnExceptionOrInError()
         Using service As New CVServiceStandIn(0, ListFile({"GetUnits"}))
             Dim client As New ODMCVService With {.Url = service.Url & "odmcv.asmx"}
             Assert.Contains("Unknown operation: GetDataTypeCV", Assert.Throws(Of SoapException)(Function() client.GetDataTypeCV()).Message)

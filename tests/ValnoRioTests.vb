@@ -5,7 +5,7 @@ Imports ESRI.ArcGIS.Geodatabase
 Imports ESRI.ArcGIS.Geometry
 Imports ValnoRio.ValnoRio
 
-''' <summary>Part 001 (ValnoRio): jobs V1–V11.</summary>
+''' <summary>Part 001 (ValnoRio): field and layer maps, edit sessions, domains, rows, map look-ups, copies, web pages and ApConfigG.</summary>
 Public Class ValnoRioTests
 
     Private Shared ReadOnly LogFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ValnoRio.log")
@@ -26,7 +26,7 @@ Public Class ValnoRioTests
     End Function
 
     <Fact>
-    Public Sub V1_FieldMapFindsFieldsAndReadsIndexesFromTwoTables()
+    Public Sub FieldMapFindsFieldsAndReadsIndexesFromTwoTables()
         Dim fields As New ApRFields
         fields.add("code", New ApRField("code", "SITECODE", "SiteID"))
         fields.add("x", New ApRField("x"))
@@ -48,7 +48,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V2_LayerMapFindsLayers()
+    Public Sub LayerMapFindsLayers()
         Dim layers As New ApRLayers
         layers.add("sites", New ApRLayer("sites", "SRC.SITES", "DST.SITES"))
         layers.add("gauges", New ApRLayer("gauges", ""))
@@ -61,7 +61,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V3_StopEditingReconcilesWithSelfUntilTheStopSucceeds()
+    Public Sub StopEditingReconcilesWithSelfUntilTheStopSucceeds()
         Dim ws As New Workspace
         Dim other As Workspace = ws.OpenVersion()
         ws.StartEditing(False)
@@ -75,7 +75,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V3_StopEditingGivesUpAfter52FailuresWithoutLoggingItself()
+    Public Sub StopEditingGivesUpAfter52FailuresWithoutLoggingItself()
         Dim before As Integer = LogLines("ReconcileWithSelf:")
         Dim stopsBefore As Integer = LogLines("StopEditing:")
         ' Not in an edit session: every stop and every reconcile fails (1 stop + 51 reconciles).
@@ -97,7 +97,7 @@ Public Class ValnoRioTests
     End Class
 
     <Fact>
-    Public Sub V3_StopEditingLogsWhenTheWorkspaceIsNoVersion()
+    Public Sub StopEditingLogsWhenTheWorkspaceIsNoVersion()
         Dim before As Integer = LogLines("ERROR StopEditing: n1 ")
         ApSConfig.StopEditing(New EditOnlyWorkspace, True)
         Assert.Equal(before + 1, LogLines("ERROR StopEditing: n1 "))
@@ -111,7 +111,7 @@ Public Class ValnoRioTests
     End Function
 
     <Fact>
-    Public Sub V4_DomainsTurnIntoHashtablesAndLookUps()
+    Public Sub DomainsTurnIntoHashtablesAndLookUps()
         Dim d As CodedValueDomain = LandUse()
         Dim ht As Hashtable = ApSConfig.CodedDomain2Hashtable(d)
         Assert.Equal("Residential", ht("1"))
@@ -134,7 +134,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V5_SetRowValueWritesTextIntoTypedFields()
+    Public Sub SetRowValueWritesTextIntoTypedFields()
         Dim t As New Table("T", New Field("NAME", esriFieldType.esriFieldTypeString), New Field("LANDUSE", esriFieldType.esriFieldTypeInteger, LandUse()),
                            New Field("FLOW", esriFieldType.esriFieldTypeDouble), New Field("SMALL", esriFieldType.esriFieldTypeSmallInteger), New Field("WHEN", esriFieldType.esriFieldTypeDate))
         Dim row As IRow = t.CreateRow()
@@ -161,7 +161,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V6_Try2OpenGivesNothingWhenMissing()
+    Public Sub Try2OpenGivesNothingWhenMissing()
         Dim ws As New Workspace
         ws.Add(New FeatureClass("Gauges"))
         ws.Add(New Table("Sites"))
@@ -172,7 +172,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V7_MapLookUpsFlattenGroupLayersAndMatchDataSetNames()
+    Public Sub MapLookUpsFlattenGroupLayersAndMatchDataSetNames()
         Dim streams As New FeatureLayer With {.Name = "Streams", .FeatureClass = New FeatureClass("HYDRO.RIVERS")}
         Dim broken As New FeatureLayer With {.Name = "Broken"}
         Dim inner As New GroupLayer With {.Name = "Inner"}
@@ -204,7 +204,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V8_CopyTable2FCDeletesFirstAndTurnsXYIntoPoints()
+    Public Sub CopyTable2FCDeletesFirstAndTurnsXYIntoPoints()
         Dim fc As New FeatureClass("SitePoints", New Field("SITECODE", esriFieldType.esriFieldTypeString), New Field("X", esriFieldType.esriFieldTypeDouble))
         fc.CreateFeature().Store()
         Assert.Equal(2, ApSConfig.CopyTable2FC(fc, Sites(), True, "X", "Y", Nothing))
@@ -226,7 +226,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V8_CopyCursor2FCCountsRowsReadAndReleasesTheCursor()
+    Public Sub CopyCursor2FCCountsRowsReadAndReleasesTheCursor()
         Dim fc As New FeatureClass("SitePoints", New Field("SITECODE", esriFieldType.esriFieldTypeString))
         Dim cursor As ICursor = Sites().Search(Nothing, False)
         Assert.Equal(2, ApSConfig.CopyCursor2FC(fc, cursor, 0, "X", "Y", Nothing))
@@ -235,12 +235,12 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V9_GetDBReaderGivesNothingWithoutAnOleDbProvider()
+    Public Sub GetDBReaderGivesNothingWithoutAnOleDbProvider()
         Assert.Null(ApSConfig.getDBReader("SELECT * FROM Sites", ApSConfig.ACCESS_CONNECTION_HEADER & "sites.mdb"))
     End Sub
 
     <Fact>
-    Public Sub V10_ShowMsgWEBWritesIntoALabelOrTextBox()
+    Public Sub ShowMsgWEBWritesIntoALabelOrTextBox()
         Dim page As New Page
         Dim label As New WebControls.Label With {.ID = "lblMSG", .Text = "old"}
         Dim box As New WebControls.TextBox With {.ID = "txtOut"}
@@ -257,7 +257,7 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V10_GetServerPathReadsTheCurrentRequest()
+    Public Sub GetServerPathReadsTheCurrentRequest()
         Dim site As String = Path.Combine(Path.GetTempPath(), "valnorio-site-" & Guid.NewGuid.ToString("N"), "maps")
         Directory.CreateDirectory(Path.Combine(site, "bin"))
         For Each dll As String In {"Tests.dll", "ValnoRioValnoRio.dll", "ESRI.ArcGIS.dll"}
@@ -269,12 +269,12 @@ Public Class ValnoRioTests
     End Sub
 
     <Fact>
-    Public Sub V11_ApConfigGLogsTimesAndReadsParameterHashtables()
-        Dim marker As String = "V11 " & Guid.NewGuid.ToString
+    Public Sub ApConfigGLogsTimesAndReadsParameterHashtables()
+        Dim marker As String = "ApConfigG " & Guid.NewGuid.ToString
         ValnoRio.ApConfigG.write2Log(marker)
         ValnoRio.ApConfigG.write2Log(marker, True)
         Dim lines() As String = File.ReadAllLines(LogFile).Where(Function(l) l.Contains(marker)).ToArray
-        Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3} V11 ", lines(0))
+        Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3} ApConfigG ", lines(0))
         Assert.EndsWith(" ERROR " & marker, lines(1))
         Assert.Matches("^2[.,]\d{3}s$", ValnoRio.ApConfigG.getDSMsg(Now.Ticks - 2 * TimeSpan.TicksPerSecond))
 
@@ -294,7 +294,7 @@ Public Class ValnoRioTests
 
 End Class
 
-''' <summary>The page of V10's one-page site: it shows what getServerPath gives for its request.</summary>
+''' <summary>The page of the getServerPath test's one-page site: it shows what getServerPath gives for its request.</summary>
 Public Class ServerPathPage
     Inherits Page
     Protected Overrides Sub OnLoad(ByVal e As EventArgs)
@@ -305,7 +305,7 @@ Public Class ServerPathPage
     End Sub
 End Class
 
-''' <summary>Mono's ASP.NET runtime, hosted in its own application domain over V10's one-page site.</summary>
+''' <summary>Mono's ASP.NET runtime, hosted in its own application domain over the getServerPath test's one-page site.</summary>
 Public Class PageHost
     Inherits MarshalByRefObject
     Public Function Request(ByVal page As String) As String
