@@ -145,15 +145,15 @@ Public Class ApSConfig
     ''' <summary>
     ''' read the min and max of the range Domain and returns a hashtable
     ''' </summary>
-    Public Shared Function RangeDomain2Hashtable(ByVal pCVDomain As IRangeDomain, _
+    Public Shared Function RangeDomain2Hashtable(ByVal pRangeDomain As IRangeDomain, _
     ByRef MinVal As Long, ByRef MaxVal As Long) As Hashtable
         Dim htCVD As New Hashtable
 
         Try
             ' CLng rounds fractional bounds to the nearest even integer on a tie, so 2.5 becomes
             ' 2. MinVal can already be set when a later step fails.
-            MinVal = CLng(pCVDomain.MinValue)
-            MaxVal = CLng(pCVDomain.MaxValue)
+            MinVal = CLng(pRangeDomain.MinValue)
+            MaxVal = CLng(pRangeDomain.MaxValue)
             htCVD.Add(K_MIN, MinVal)
             htCVD.Add(K_MAX, MaxVal)
 
@@ -350,7 +350,7 @@ Public Class ApSConfig
                 ' Only a Label or TextBox is written. A missing control or any other type is
                 ' ignored silently.
                 ctrl = page.FindControl(controlName)
-                ' A negative ds adds no data-source text.
+                ' A negative ds adds no elapsed-time text.
                 If ds >= 0 Then
                     sMsg &= " ds=" & getDSMsg(ds)
                 End If
